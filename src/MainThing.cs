@@ -1,0 +1,10 @@
+using System.Windows.Forms;
+using TemperatureConverter;
+
+public class MainThing
+	{
+		static void Main() {
+                        // Runs the converter form on the message loop until it closes.
+                        Application.Run(new FormTempConverter());
+                }
+	}
