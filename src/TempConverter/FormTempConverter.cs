@@ -125,5 +125,44 @@ namespace TempConverter
 			// give the intended precedence, with & grouped before |.
 			if(key==(int)'\b' | key>44 & key<=46){e.Handled=false;}
 		}
+
+		private void cbCelsius_TextChanged(object sender, System.EventArgs e)
+		{
+			// An empty field or a lone "-" clears the other field. Only the focused field converts,
+			// so the text it writes into the other field is not converted back.
+			if(editCelsius.Text.Length <= 0 | editCelsius.Text.Equals("-")){editFahrenheight.Text = ""; return;}
+			if(editCelsius.Focused == false){return;}
+			try
+			{
+				// Celsius to Fahrenheit: 100 * 9 / 5 + 32 = 212.
+				editFahrenheight.Text = (Convert.ToSingle(editCelsius.Text) * 9 / 5 + 32).ToString();
+			}
+			catch(System.OverflowException){editFahrenheight.Text = "Overflow";}
+			catch(System.FormatException){editFahrenheight.Text = "Format";}
+		}
+
+		private void cbFahrenheight_TextChanged(object sender, System.EventArgs e)
+		{
+			if(editFahrenheight.Text.Length <= 0 | editFahrenheight.Text.Equals("-")){editCelsius.Text = ""; return;}
+			if(editFahrenheight.Focused == false){return;}
+			try
+			{
+				// Fahrenheit to Celsius: (212 - 32) * 5 / 9 = 100.
+				editCelsius.Text = ((Convert.ToSingle(editFahrenheight.Text) - 32) * 5 / 9).ToString();
+			}
+			catch(System.OverflowException){editCelsius.Text = "Overflow";}
+			catch(System.FormatException){editCelsius.Text = "Format";}
+		}
+
+		// Entering a field clears the error word that the other field's handler left in it.
+		private void cbCelsius_Enter(object sender, System.EventArgs e)
+		{
+			if(editCelsius.Text == "Overflow" | editCelsius.Text == "Format"){editCelsius.Text = "";}
+		}
+
+		private void cbFahrenheight_Enter(object sender, System.EventArgs e)
+		{
+			if(editFahrenheight.Text == "Overflow" | editFahrenheight.Text == "Format"){editFahrenheight.Text = "";}
+		}
 	}
 }
