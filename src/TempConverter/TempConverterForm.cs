@@ -14,6 +14,12 @@ namespace TempConverter
 
 		private System.ComponentModel.Container components = null;
 
+		[STAThread]
+		public static void Main()
+		{
+			Application.Run(new TempConverterForm());
+		}
+
 		public TempConverterForm()
 		{
 			InitializeComponent();
