@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.Globalization;
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -135,7 +136,7 @@ namespace TempConverter
 			try
 			{
 				// Celsius to Fahrenheit: 100 * 9 / 5 + 32 = 212.
-				editFahrenheight.Text = (Convert.ToSingle(editCelsius.Text) * 9 / 5 + 32).ToString();
+				editFahrenheight.Text = (Convert.ToSingle(editCelsius.Text, CultureInfo.InvariantCulture) * 9 / 5 + 32).ToString(CultureInfo.InvariantCulture);
 			}
 			catch(System.OverflowException){editFahrenheight.Text = "Overflow";}
 			catch(System.FormatException){editFahrenheight.Text = "Format";}
@@ -148,7 +149,7 @@ namespace TempConverter
 			try
 			{
 				// Fahrenheit to Celsius: (212 - 32) * 5 / 9 = 100.
-				editCelsius.Text = ((Convert.ToSingle(editFahrenheight.Text) - 32) * 5 / 9).ToString();
+				editCelsius.Text = ((Convert.ToSingle(editFahrenheight.Text, CultureInfo.InvariantCulture) - 32) * 5 / 9).ToString(CultureInfo.InvariantCulture);
 			}
 			catch(System.OverflowException){editCelsius.Text = "Overflow";}
 			catch(System.FormatException){editCelsius.Text = "Format";}

@@ -1,6 +1,7 @@
 using System;
 using System.ComponentModel;
 using System.Drawing;
+using System.Globalization;
 using System.Windows.Forms;
 
 namespace TempConverter
@@ -113,7 +114,7 @@ namespace TempConverter
 				float fCelsius = 0.0f;
 				try
 				{
-					fCelsius = Convert.ToSingle(sCelsius);
+					fCelsius = Convert.ToSingle(sCelsius, CultureInfo.InvariantCulture);
 					// Example: 100 gives 100 * 9 / 5 + 32 = 212.
 					fCelsius = (float) (fCelsius * 9.0f/5.0f + 32);
 				}
@@ -128,7 +129,7 @@ namespace TempConverter
                     return;
                 }
                 
-				editFahrenheight.Text = Convert.ToString(fCelsius);
+				editFahrenheight.Text = Convert.ToString(fCelsius, CultureInfo.InvariantCulture);
 			}
 
 		}
@@ -148,7 +149,7 @@ namespace TempConverter
 					// Parsing goes through float in both directions, so Fahrenheit keeps float
 					// range and precision even though the result is a double; 212 gives (212 - 32)
 					// * 5 / 9 = 100.
-					dCelsius = Convert.ToSingle(sFahr);
+					dCelsius = Convert.ToSingle(sFahr, CultureInfo.InvariantCulture);
 					dCelsius = (dCelsius - 32) * 5.0/9.0;
 				}
 				catch(System.OverflowException)
@@ -162,7 +163,7 @@ namespace TempConverter
                     return;
                 }
                 
-				editCelsius.Text = Convert.ToString(dCelsius);
+				editCelsius.Text = Convert.ToString(dCelsius, CultureInfo.InvariantCulture);
 			}
 		}
 

@@ -3,6 +3,7 @@ namespace TemperatureConverter
 	using System;
 	using System.Windows.Forms;
 	using System.Drawing;
+	using System.Globalization;
 	
 	/// <summary>
 	/// Summary description for FormTempConverter.
@@ -119,7 +120,7 @@ namespace TemperatureConverter
 			float fltCelsius = 0;
 			try
 			{
-				fltCelsius = Convert.ToSingle(editCelsius.Text);
+				fltCelsius = Convert.ToSingle(editCelsius.Text, CultureInfo.InvariantCulture);
 				// Celsius to Fahrenheit, e.g. 100 * 9 / 5 + 32 = 212.
 				fltCelsius = (fltCelsius * 9 / 5) + 32;
 			}
@@ -135,7 +136,7 @@ namespace TemperatureConverter
 				editFahrenheight.Text = "Format";
 				return;
 			}
-			editFahrenheight.Text = fltCelsius.ToString();
+			editFahrenheight.Text = fltCelsius.ToString(CultureInfo.InvariantCulture);
 		}
 
 		// Handler for Fahrenheight Text Changes
@@ -163,7 +164,7 @@ namespace TemperatureConverter
 			float fltFahrenheight = 0;
 			try
 			{
-				fltFahrenheight = Convert.ToSingle(editFahrenheight.Text);
+				fltFahrenheight = Convert.ToSingle(editFahrenheight.Text, CultureInfo.InvariantCulture);
 				// Fahrenheit to Celsius, e.g. (212 - 32) * 5 / 9 = 100.
 				fltFahrenheight = (fltFahrenheight - 32) * 5 / 9;
 			}
@@ -177,7 +178,7 @@ namespace TemperatureConverter
 				editCelsius.Text = "Format";
 				return;
 			}
-			editCelsius.Text = fltFahrenheight.ToString();
+			editCelsius.Text = fltFahrenheight.ToString(CultureInfo.InvariantCulture);
 		}
 
 		// Handler for Key Presses in Both Fahrenheight and Celsius

@@ -57,20 +57,25 @@ public class FormTests
 		return args.Handled;
 	}
 
-	[Test]
+	// A locale with comma decimals: the fields still take and show the point that the key filter lets through.
+	[Test, SetCulture("de-DE")]
 	public void CelsiusToFahrenheit()
 	{
 		Type(celsius, "100");
 		Assert.AreEqual("212", fahrenheit.Text);
+		celsius.Text = "37.5";
+		Assert.AreEqual("99.5", fahrenheit.Text);
 	}
 
-	[Test]
+	[Test, SetCulture("de-DE")]
 	public void FahrenheitToCelsius()
 	{
 		Type(fahrenheit, "212");
 		Assert.AreEqual("100", celsius.Text);
 		fahrenheit.Text = "100";
 		Assert.AreEqual(celsiusFor100Fahrenheit, celsius.Text);
+		fahrenheit.Text = "99.5";
+		Assert.AreEqual("37.5", celsius.Text);
 	}
 
 	[Test]

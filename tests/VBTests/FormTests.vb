@@ -39,16 +39,21 @@ Public Class FormTests
     Return args.Handled
   End Function
 
-  <Test()> _
+  ' A locale with comma decimals: the fields still take and show the point that the key filter lets through.
+  <Test(), SetCulture("de-DE")> _
   Public Sub CelsiusToFahrenheit()
     Type(celsius, "100")
     Assert.AreEqual("212", fahrenheit.Text)
+    celsius.Text = "37.5"
+    Assert.AreEqual("99.5", fahrenheit.Text)
   End Sub
 
-  <Test()> _
+  <Test(), SetCulture("de-DE")> _
   Public Sub FahrenheitToCelsius()
     Type(fahrenheit, "212")
     Assert.AreEqual("100", celsius.Text)
+    fahrenheit.Text = "99.5"
+    Assert.AreEqual("37.5", celsius.Text)
   End Sub
 
   <Test()> _

@@ -46,7 +46,7 @@ Partial Public Class TempConverterForm
     Else
       Dim newDigit As Single = 0.0
       Try
-        newDigit = Convert.ToSingle(editCelsius.Text)
+        newDigit = Convert.ToSingle(editCelsius.Text, System.Globalization.CultureInfo.InvariantCulture)
         ' 100 gives 100 * 9 / 5 + 32 = 212.
         newDigit = (newDigit * 9 / 5) + 32
       Catch ex As OverflowException
@@ -57,7 +57,7 @@ Partial Public Class TempConverterForm
         editFahrenheight.Text = "Format"
         Exit Sub
       End Try
-      editFahrenheight.Text = newDigit.ToString()
+      editFahrenheight.Text = newDigit.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
   End Sub 'editCelsius_TextChanged 
 
@@ -73,7 +73,7 @@ Partial Public Class TempConverterForm
     Else
       Dim newDigit As Single = 0.0
       Try
-        newDigit = Convert.ToSingle(editFahrenheight.Text)
+        newDigit = Convert.ToSingle(editFahrenheight.Text, System.Globalization.CultureInfo.InvariantCulture)
         ' 212 gives (212 - 32) * 5 / 9 = 100.
         newDigit = ((newDigit - 32) * 5 / 9)
       Catch ex As OverflowException
@@ -83,7 +83,7 @@ Partial Public Class TempConverterForm
         editCelsius.Text = "Format"
         Exit Sub
       End Try
-      editCelsius.Text = newDigit.ToString()
+      editCelsius.Text = newDigit.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
   End Sub 'editFahrenheight_TextChanged 
 
