@@ -119,12 +119,11 @@ namespace TempConverter
 		{
 			// Every key starts out rejected; the lines below re-allow only digits, backspace, '-'
 			// and '.'.
-			bool ishandled = true; e.Handled = ishandled;
-			if(char.IsDigit(e.KeyChar)==ishandled){e.Handled=false;}
-			int key=(int)e.KeyChar;
-			// The range 45 to 46 is exactly '-' and '.'. The non-short-circuit operators still
-			// give the intended precedence, with & grouped before |.
-			if(key==(int)'\b' | key>44 & key<=46){e.Handled=false;}
+			e.Handled = true;
+			if(char.IsDigit(e.KeyChar)){e.Handled=false;}
+			// The range '-' to '.' is exactly those two characters. The non-short-circuit operators
+			// still give the intended precedence, with & grouped before |.
+			if(e.KeyChar=='\b' | e.KeyChar>='-' & e.KeyChar<='.'){e.Handled=false;}
 		}
 
 		private void cbCelsius_TextChanged(object sender, System.EventArgs e)
