@@ -116,7 +116,7 @@ namespace TempConverter
 				{
 					fCelsius = Convert.ToSingle(sCelsius, CultureInfo.InvariantCulture);
 					// Example: 100 gives 100 * 9 / 5 + 32 = 212.
-					fCelsius = (float) (fCelsius * 9.0f/5.0f + 32);
+					fCelsius = fCelsius * 9.0f/5.0f + 32;
 				}
 				catch(System.OverflowException)
 				{
@@ -169,11 +169,10 @@ namespace TempConverter
 
 		private void cbcheck_KeyPress(Object sender, System.Windows.Forms.KeyPressEventArgs e)
 		{
-			bool flag = true;
 			// Keys are rejected by default; only digits, backspace, minus and period are let
 			// through. Pasted text skips this check, so the parse can still fail.
 			e.Handled = true;
-			if(char.IsDigit(e.KeyChar) == flag)
+			if(char.IsDigit(e.KeyChar))
 				e.Handled = false;
 
 			switch(e.KeyChar)
