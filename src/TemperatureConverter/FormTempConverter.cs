@@ -196,7 +196,7 @@ namespace TemperatureConverter
 			switch(e.KeyChar)
 			{
 				// Backspace must pass or the user could not delete.
-				case (char)(8):
+				case '\b':
 				case '-':
 				case '.':
 					e.Handled = false;
