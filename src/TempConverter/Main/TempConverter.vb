@@ -44,11 +44,11 @@ Partial Public Class TempConverterForm
     ElseIf Not editCelsius.Focused Then
       Exit Sub
     Else
-      Dim newDigit As Single = 0.0
+      Dim temperature As Single = 0.0
       Try
-        newDigit = Convert.ToSingle(editCelsius.Text, System.Globalization.CultureInfo.InvariantCulture)
+        temperature = Convert.ToSingle(editCelsius.Text, System.Globalization.CultureInfo.InvariantCulture)
         ' 100 gives 100 * 9 / 5 + 32 = 212.
-        newDigit = (newDigit * 9 / 5) + 32
+        temperature = (temperature * 9 / 5) + 32
       Catch ex As OverflowException
         editFahrenheight.Text = "Overflow"
         ' Leaving here keeps the message from being overwritten below.
@@ -57,7 +57,7 @@ Partial Public Class TempConverterForm
         editFahrenheight.Text = "Format"
         Exit Sub
       End Try
-      editFahrenheight.Text = newDigit.ToString(System.Globalization.CultureInfo.InvariantCulture)
+      editFahrenheight.Text = temperature.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
   End Sub 'editCelsius_TextChanged 
 
@@ -71,11 +71,11 @@ Partial Public Class TempConverterForm
     ElseIf Not editFahrenheight.Focused Then
       Exit Sub
     Else
-      Dim newDigit As Single = 0.0
+      Dim temperature As Single = 0.0
       Try
-        newDigit = Convert.ToSingle(editFahrenheight.Text, System.Globalization.CultureInfo.InvariantCulture)
+        temperature = Convert.ToSingle(editFahrenheight.Text, System.Globalization.CultureInfo.InvariantCulture)
         ' 212 gives (212 - 32) * 5 / 9 = 100.
-        newDigit = ((newDigit - 32) * 5 / 9)
+        temperature = ((temperature - 32) * 5 / 9)
       Catch ex As OverflowException
         editCelsius.Text = "Overflow"
         Exit Sub
@@ -83,7 +83,7 @@ Partial Public Class TempConverterForm
         editCelsius.Text = "Format"
         Exit Sub
       End Try
-      editCelsius.Text = newDigit.ToString(System.Globalization.CultureInfo.InvariantCulture)
+      editCelsius.Text = temperature.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
   End Sub 'editFahrenheight_TextChanged 
 
